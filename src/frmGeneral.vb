@@ -170,7 +170,7 @@ Public Class frmGeneral
                                         If CDbl(buffer(12)) = 0 Then Data = Data & ", тип чека - продажа" Else Data = Data & ", тип чека - возврат"
                                         Data = Data & ", номер смены - " & buffer(13)
                                         Data = Data & ", код схемы скидок - " & buffer(14)
-                                        Data = Data & ", код скидки - " & buffer(14)
+                                        Data = Data & ", код скидки - " & buffer(15)
                                         .SubItems.Add(Data)
 
                                     Case Is = 37 ' скидка на чек
@@ -179,7 +179,7 @@ Public Class frmGeneral
                                         If CDbl(buffer(12)) = 0 Then Data = Data & ", тип чека - продажа" Else Data = Data & ", тип чека - возврат"
                                         Data = Data & ", номер смены - " & buffer(13)
                                         Data = Data & ", код схемы скидок - " & buffer(14)
-                                        Data = Data & ", код скидки - " & buffer(14)
+                                        Data = Data & ", код скидки - " & buffer(15)
                                         .SubItems.Add(Data)
 
 
