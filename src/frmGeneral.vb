@@ -128,7 +128,7 @@ Public Class frmGeneral
                                         If CDbl(buffer(12)) = 0 Then Data = Data & ", тип чека - продажа" Else Data = Data & ", тип чека - возврат"
                                         Data = Data & ", номер смены - " & buffer(13)
                                         Data = Data & ", цена со скидкой - " & buffer(14)
-                                        Data = Data & ", сумма со скидкой - " & buffer(15) & vbNewLine
+                                        Data = Data & ", сумма со скидкой - " & buffer(15)
                                         Data = Data & ", код фискального регистратора - " & buffer(16)
                                         If Not buffer(7) = "" Then Data = Data & ", код товара - " & buffer(7)
                                         If Not buffer(17) = "" Then Data = Data & ", артикул - " & buffer(17)
@@ -182,6 +182,8 @@ Public Class frmGeneral
                                         Data = Data & ", код скидки - " & buffer(15)
                                         .SubItems.Add(Data)
 
+                                    Case Else ' unknown codes get an empty details cell, which the double-click reads
+                                        .SubItems.Add(Data)
 
                                 End Select
                             End With
@@ -232,9 +234,8 @@ Public Class frmGeneral
 
     Private Sub LV_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles LV.MouseDoubleClick
         Try
-            ' If no row has focus, FocusedItem is Nothing and the empty Catch swallows the error,
-            ' so nothing is shown.
-            If LV.FocusedItem.Index = -1 Then
+            ' If no row has focus, FocusedItem is Nothing and nothing is shown.
+            If LV.FocusedItem Is Nothing Then
             Else
                 Dim bufNumber As String = ""
                 ' Mid from position 2 drops the first character of the operation number, which is
