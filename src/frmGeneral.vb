@@ -237,20 +237,20 @@ Public Class frmGeneral
             ' If no row has focus, FocusedItem is Nothing and nothing is shown.
             If LV.FocusedItem Is Nothing Then
             Else
-                Dim bufNumber As String = ""
+                Dim bufMessage As String = ""
                 ' Mid from position 2 drops the first character of the operation number, which is
                 ' the line feed left at the start of each line by the split on load.
-                bufNumber = "Номер операции - " & Mid(LV.Items(LV.FocusedItem.Index).SubItems(0).Text, 2) & vbNewLine
-                bufNumber = bufNumber & "Дата и время - " & LV.Items(LV.FocusedItem.Index).SubItems(1).Text & "  " & LV.Items(LV.FocusedItem.Index).SubItems(2).Text & vbNewLine
-                bufNumber = bufNumber & "Тип операции - " & LV.Items(LV.FocusedItem.Index).SubItems(3).Text & vbNewLine & vbNewLine
+                bufMessage = "Номер операции - " & Mid(LV.Items(LV.FocusedItem.Index).SubItems(0).Text, 2) & vbNewLine
+                bufMessage = bufMessage & "Дата и время - " & LV.Items(LV.FocusedItem.Index).SubItems(1).Text & "  " & LV.Items(LV.FocusedItem.Index).SubItems(2).Text & vbNewLine
+                bufMessage = bufMessage & "Тип операции - " & LV.Items(LV.FocusedItem.Index).SubItems(3).Text & vbNewLine & vbNewLine
 
                 ' Each comma starts a new line in the message box, so commas inside a field value
                 ' also break the line.
                 Dim BufPositions() As String = LV.Items(LV.FocusedItem.Index).SubItems(7).Text.Split(",")
                 For i As Integer = 0 To BufPositions.Count - 1
-                    bufNumber = bufNumber & BufPositions(i) & vbNewLine
+                    bufMessage = bufMessage & BufPositions(i) & vbNewLine
                 Next
-                MsgBox(bufNumber)
+                MsgBox(bufMessage)
             End If
 
 
